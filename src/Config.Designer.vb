@@ -44,6 +44,7 @@ Partial Class Config
         Me.txWeigher.Name = "txWeigher"
         Me.txWeigher.Size = New System.Drawing.Size(180, 29)
         Me.txWeigher.TabIndex = 20
+        Me.txWeigher.Text = "0"
         Me.txWeigher.Visible = False
         '
         'txScanner
@@ -53,6 +54,7 @@ Partial Class Config
         Me.txScanner.Name = "txScanner"
         Me.txScanner.Size = New System.Drawing.Size(180, 29)
         Me.txScanner.TabIndex = 19
+        Me.txScanner.Text = "0"
         Me.txScanner.Visible = False
         '
         'Label6

@@ -26,6 +26,7 @@ Partial Class Report
         Me.dtHingga = New System.Windows.Forms.DateTimePicker()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.DataGridView1 = New System.Windows.Forms.DataGridView()
+        Me.colImage = New System.Windows.Forms.DataGridViewImageColumn()
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
         Me.btReport = New System.Windows.Forms.Button()
         Me.btRefresh = New System.Windows.Forms.Button()
@@ -66,6 +67,7 @@ Partial Class Report
         Me.DataGridView1.AllowUserToAddRows = False
         Me.DataGridView1.AllowUserToDeleteRows = False
         Me.DataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colImage})
         Me.DataGridView1.Location = New System.Drawing.Point(18, 88)
         Me.DataGridView1.Margin = New System.Windows.Forms.Padding(4, 5, 4, 5)
         Me.DataGridView1.Name = "DataGridView1"
@@ -73,6 +75,13 @@ Partial Class Report
         Me.DataGridView1.RowTemplate.Height = 40
         Me.DataGridView1.Size = New System.Drawing.Size(1254, 471)
         Me.DataGridView1.TabIndex = 4
+        '
+        'colImage
+        '
+        Me.colImage.DataPropertyName = "Image"
+        Me.colImage.HeaderText = "Image"
+        Me.colImage.Name = "Image"
+        Me.colImage.ReadOnly = True
         '
         'btReport
         '
@@ -158,4 +167,5 @@ Partial Class Report
     Friend WithEvents rbScanning As RadioButton
     Friend WithEvents rbTglProduksi As RadioButton
     Friend WithEvents Button1 As Button
+    Friend WithEvents colImage As DataGridViewImageColumn
 End Class

@@ -79,6 +79,14 @@ Public Class Report
         DataGridView1.Columns("Shift").Visible = False
     End Sub
 
+    Private Sub DataGridView1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DataGridView1.CellFormatting
+        ' A row with no image shows an empty cell: Mono's image cell can't draw a null value.
+        If e.Value Is DBNull.Value AndAlso TypeOf DataGridView1.Columns(e.ColumnIndex) Is DataGridViewImageColumn Then
+            e.Value = Nothing
+            e.FormattingApplied = True
+        End If
+    End Sub
+
     Private Sub Report_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' en-US gives English month names for "MMM" and a point as decimal separator, for the
         ' whole UI thread.
