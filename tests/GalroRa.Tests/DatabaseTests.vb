@@ -80,7 +80,8 @@ Public Class DatabaseTests
 
     <Fact>
     Sub ConfigSavesNothingWhenTheMinLimitIsNotANumber()
-        SaveConfig(12.5D)
+        ' No row yet: the hidden COM port fields start valid, so OK reaches the min limit.
+        Query("delete from renvovo_config where compname=@p0", Here)
         Assert.Null(ShowMain())
         Dim message As String = Nothing
         Using Answer(Sub(f)
@@ -95,7 +96,7 @@ Public Class DatabaseTests
         End Using
 
         Assert.Equal("Mohon Masukkan Format Min Limit Berat dengan Benar", message)
-        Assert.Equal(12.5D, CDec(Query("select minlimit from renvovo_config where compname=@p0", Here).Rows(0)(0)))
+        Assert.Equal(0, Query("select * from renvovo_config where compname=@p0", Here).Rows.Count)
     End Sub
 
     <Fact>
