@@ -16,8 +16,9 @@ Public Class DatabaseTests
     End Function
 
     ''' <summary>
-    ''' This computer's rows A (made 1 March 07:30, shift 3, under its limit, verified by D), B (made
-    ''' 3 March 23:59, shift 2), C (made 4 March, weighed 2 March) and D, and one row of another
+    ''' This computer's rows A (made 1 March 07:30, shift 3, under its limit), B (made
+    ''' 3 March 23:59, shift 2), C (made 4 March, weighed 2 March) and D (accid A, so never listed),
+    ''' and one row of another
     ''' computer.
     ''' </summary>
     Private Shared Sub SeedHistory()
