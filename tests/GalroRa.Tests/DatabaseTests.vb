@@ -18,8 +18,7 @@ Public Class DatabaseTests
     ''' <summary>
     ''' This computer's rows A (made 1 March 07:30, shift 3, under its limit), B (made
     ''' 3 March 23:59, shift 2), C (made 4 March, weighed 2 March) and D (accid A, so never listed),
-    ''' and one row of another
-    ''' computer.
+    ''' and one row of another computer.
     ''' </summary>
     Private Shared Sub SeedHistory()
         Query("delete from renvovo_history where compname in (@p0, @p1)", Here, Other)
