@@ -23,6 +23,13 @@ Public Class Config
             Exit Sub
         End Try
 
+        Try
+            Dim t As Int32 = CInt(txTimeout.Text)
+        Catch ex As Exception
+            MsgBox("Mohon Masukkan Format Timeout Timbangan dengan Benar")
+            Exit Sub
+        End Try
+
         ' Delete then insert keeps at most one config row per computer name, which Config_Load
         ' reads as Rows(0).
         sqlconf = New SqlDataAdapter("delete from " & Form1.DBName & "_config where compname=@compname", Form1.sql_conn)

@@ -96,13 +96,13 @@ Public Class Report
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         ' Y is -1 when the grid has no current cell.
-        Dim currentrowindex As Short = DataGridView1.CurrentCellAddress.Y
+        Dim currentrowindex As Integer = DataGridView1.CurrentCellAddress.Y
         If currentrowindex = -1 Then Exit Sub
 
         ' A row with no image, or bytes that aren't an image, ends here with no message.
         Try
             Dim bytes As Byte() = CType(DataGridView1("Image", currentrowindex).Value, Byte())
-            ' The stream is left open because the bitmap reads from it for its lifetime.
+            ' The stream stays open while the bitmap is shown, because the bitmap reads from it.
             Dim ms As New MemoryStream(bytes, False)
             Dim bmp As Bitmap = Image.FromStream(ms)
 
@@ -110,6 +110,7 @@ Public Class Report
             SI.PictureBox1.BackgroundImage = bmp
             SI.PictureBox1.BackgroundImageLayout = ImageLayout.Zoom
             SI.ShowDialog()
+            SI.Dispose() : bmp.Dispose() : ms.Dispose()
         Catch ex As Exception
         End Try
 

@@ -79,24 +79,29 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
-    Sub ConfigSavesNothingWhenTheMinLimitIsNotANumber()
+    Sub ConfigSavesNothingWhenTheMinLimitOrTheTimeoutIsNotANumber()
         ' No row yet: the hidden COM port fields start valid, so OK reaches the min limit.
         Query("delete from renvovo_config where compname=@p0", Here)
         Assert.Null(ShowMain())
-        Dim message As String = Nothing
+        Dim messages As New List(Of String)
         Using Answer(Sub(f)
                          If TypeOf f Is GalroRa.Config Then
-                             CType(f, GalroRa.Config).txMinLimit.Text = "abc"
-                             CType(f, GalroRa.Config).btOK.PerformClick()
+                             Dim config = CType(f, GalroRa.Config)
+                             config.txMinLimit.Text = "abc"
+                             config.btOK.PerformClick()
+                             config.txMinLimit.Text = "5"
+                             config.txTimeout.Text = ""
+                             config.btOK.PerformClick()
                          Else
-                             message = MessageText(f)
+                             messages.Add(MessageText(f))
                          End If
                      End Sub)
             Main.btConfig.PerformClick()
         End Using
 
-        Assert.Equal("Mohon Masukkan Format Min Limit Berat dengan Benar", message)
+        Assert.Equal({"Mohon Masukkan Format Min Limit Berat dengan Benar", "Mohon Masukkan Format Timeout Timbangan dengan Benar"}, messages)
         Assert.Equal(0, Query("select * from renvovo_config where compname=@p0", Here).Rows.Count)
+        Assert.Equal(0D, Main.minlimitDef)
     End Sub
 
     <Fact>

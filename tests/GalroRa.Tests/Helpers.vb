@@ -34,8 +34,8 @@ Public MustInherit Class FormTest
 
     ''' <summary>
     ''' Hands each modal form that opens while the returned timer runs to answer, once, and closes it
-    ''' if answer left it open. The answer runs from the dialog's message loop, so the dialogs that it
-    ''' opens in turn are answered too.
+    ''' if answer left it open or threw. The answer runs from the dialog's message loop, so the
+    ''' dialogs that it opens in turn are answered too.
     ''' </summary>
     Protected Shared Function Answer(answerForm As Action(Of Form)) As Timer
         Dim seen As New HashSet(Of Form)
@@ -43,8 +43,11 @@ Public MustInherit Class FormTest
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
                                    If seen.Add(f) Then f.BeginInvoke(Sub()
-                                                                         answerForm(f)
-                                                                         If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                                                         Try
+                                                                             answerForm(f)
+                                                                         Finally
+                                                                             If Not f.IsDisposed AndAlso f.Visible Then f.Close()
+                                                                         End Try
                                                                      End Sub)
                                Next
                            End Sub
