@@ -163,7 +163,6 @@ Partial Class Report
     Friend WithEvents SaveFileDialog1 As SaveFileDialog
     Friend WithEvents btReport As Button
     Friend WithEvents btRefresh As Button
-    Friend WithEvents RadioButton1 As RadioButton
     Friend WithEvents rbScanning As RadioButton
     Friend WithEvents rbTglProduksi As RadioButton
     Friend WithEvents Button1 As Button
