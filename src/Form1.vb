@@ -56,6 +56,6 @@ Public Class Form1
     Private Sub btShift_Click(sender As Object, e As EventArgs) Handles btShift.Click
         Dim sh As New Shift
         sh.ShowDialog()
-        If sh.dat > 0 Then lbShift.Text = "Shift " & sh.dat
+        If sh.chosenShift > 0 Then lbShift.Text = "Shift " & sh.chosenShift
     End Sub
 End Class
